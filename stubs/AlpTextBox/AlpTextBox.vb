@@ -113,8 +113,8 @@ Public Class AlpTextBox
 	Public Property [ReadOnly] As Boolean
 
 	Public Sub NewFile()
-		SetDocument("")
 		_fileName = Nothing
+		SetDocument("")
 	End Sub
 
 	''' <summary>
@@ -128,8 +128,8 @@ Public Class AlpTextBox
 			Return False
 		End Try
 
-		SetDocument(text)
 		_fileName = path
+		SetDocument(text)
 		Return True
 	End Function
 
