@@ -142,7 +142,7 @@ Public Class AlpTextBox
 	''' </summary>
 	Public Function SaveFile(ByVal path As String) As Boolean
 		Try
-			File.WriteAllText(path, String.Join(vbCrLf, lines), Encoding.Default)
+			File.WriteAllBytes(path, Encoding.Default.GetBytes(String.Join(vbCrLf, lines)))
 		Catch ex As Exception
 			Return False
 		End Try
@@ -574,6 +574,7 @@ Public Class AlpTextBox
 			widest = Math.Max(widest, CellOf(y, lines(y).Length) + 1)
 		Next
 
+		' Each bar takes room from the other's view, so the first is looked at again.
 		showH = False
 		showV = lines.Count > PageLines()
 		showH = widest > PageCells()
