@@ -663,6 +663,7 @@ Public Class AlpTextBox
 		Dim colors As Color() = {_textColor, _keywordColor, _commentColor, _stringColor, _selectionColor}
 		Dim brushes As SolidBrush() = Array.ConvertAll(colors, Function(c) New SolidBrush(c))
 		Dim mark As New Pen(SystemColors.GrayText)
+		Dim selectionBack As New SolidBrush(_selectionBackColor)
 		Dim selMin As Point = SelectionMin()
 		Dim selMax As Point = SelectionMax()
 		g.Clear(_textBackColor)
@@ -683,9 +684,7 @@ Public Class AlpTextBox
 				Dim w As Integer = If(i < s.Length, CellsOf(s(i), cell), 1)
 				Dim selected As Boolean = Not Before(New Point(i, y), selMin) AndAlso Before(New Point(i, y), selMax)
 				If selected Then
-					Using b As New SolidBrush(_selectionBackColor)
-						g.FillRectangle(b, px, py, w * cellWidth, lineHeight)
-					End Using
+					g.FillRectangle(selectionBack, px, py, w * cellWidth, lineHeight)
 				End If
 
 				If i = s.Length Then
@@ -735,6 +734,7 @@ Public Class AlpTextBox
 		End If
 
 		mark.Dispose()
+		selectionBack.Dispose()
 		For Each b As SolidBrush In brushes
 			b.Dispose()
 		Next
