@@ -322,7 +322,7 @@ Public Class AlpTextBox
 		End Get
 		Set(ByVal value As Boolean)
 			_keywordMatchCase = value
-			ViewChanged()
+			Invalidate()
 		End Set
 	End Property
 
@@ -372,7 +372,7 @@ Public Class AlpTextBox
 		End Get
 		Set(ByVal value As Boolean)
 			_showTabMark = value
-			ViewChanged()
+			Invalidate()
 		End Set
 	End Property
 
@@ -382,7 +382,7 @@ Public Class AlpTextBox
 		End Get
 		Set(ByVal value As Boolean)
 			_showNewLineMark = value
-			ViewChanged()
+			Invalidate()
 		End Set
 	End Property
 
@@ -392,7 +392,7 @@ Public Class AlpTextBox
 		End Get
 		Set(ByVal value As Color)
 			_textColor = value
-			ViewChanged()
+			Invalidate()
 		End Set
 	End Property
 
@@ -402,7 +402,7 @@ Public Class AlpTextBox
 		End Get
 		Set(ByVal value As Color)
 			_textBackColor = value
-			ViewChanged()
+			Invalidate()
 		End Set
 	End Property
 
@@ -412,7 +412,7 @@ Public Class AlpTextBox
 		End Get
 		Set(ByVal value As Color)
 			_keywordColor = value
-			ViewChanged()
+			Invalidate()
 		End Set
 	End Property
 
@@ -422,7 +422,7 @@ Public Class AlpTextBox
 		End Get
 		Set(ByVal value As Color)
 			_commentColor = value
-			ViewChanged()
+			Invalidate()
 		End Set
 	End Property
 
@@ -432,7 +432,7 @@ Public Class AlpTextBox
 		End Get
 		Set(ByVal value As Color)
 			_stringColor = value
-			ViewChanged()
+			Invalidate()
 		End Set
 	End Property
 
@@ -442,7 +442,7 @@ Public Class AlpTextBox
 		End Get
 		Set(ByVal value As Color)
 			_selectionColor = value
-			ViewChanged()
+			Invalidate()
 		End Set
 	End Property
 
@@ -452,7 +452,7 @@ Public Class AlpTextBox
 		End Get
 		Set(ByVal value As Color)
 			_selectionBackColor = value
-			ViewChanged()
+			Invalidate()
 		End Set
 	End Property
 
@@ -462,7 +462,7 @@ Public Class AlpTextBox
 		End Get
 		Set(ByVal value As Color)
 			_currentLineColor = value
-			ViewChanged()
+			Invalidate()
 		End Set
 	End Property
 
@@ -472,7 +472,7 @@ Public Class AlpTextBox
 		End Get
 		Set(ByVal value As Color)
 			_rulerColor = value
-			ViewChanged()
+			Invalidate()
 		End Set
 	End Property
 
@@ -482,7 +482,7 @@ Public Class AlpTextBox
 		End Get
 		Set(ByVal value As Color)
 			_lineNoColor = value
-			ViewChanged()
+			Invalidate()
 		End Set
 	End Property
 
@@ -492,12 +492,13 @@ Public Class AlpTextBox
 		End Get
 		Set(ByVal value As Color)
 			_lineNoBackColor = value
-			ViewChanged()
+			Invalidate()
 		End Set
 	End Property
 
 	''' <summary>
-	''' Measures the cells from TextFont, lays out the scroll bars again and repaints.
+	''' Measures the cells from TextFont, lays out the scroll bars again and repaints. Only what
+	''' moves the text calls it: colours and marks just repaint.
 	''' </summary>
 	Private Sub ViewChanged()
 		Using bmp As New Bitmap(1, 1), g As Graphics = Graphics.FromImage(bmp)
