@@ -528,7 +528,9 @@ Public Class Form1
 		ElseIf r = DialogResult.Cancel Then
 			Return False
 		Else
-			Return SaveFile()
+			Dim saved As Boolean = SaveFile()
+			SetTitle()
+			Return saved
 		End If
 
 	End Function

@@ -71,6 +71,28 @@ Public Class Form1Tests
 		Return CountColor(f, c, New Rectangle(Point.Empty, f.alpTextBox1.Size))
 	End Function
 
+	''' <summary>
+	''' Closes each modal dialog that opens from now on with the next of the results, as a user's
+	''' click would.
+	''' </summary>
+	Private Shared Sub Answer(ByVal f As Form1, ByVal ParamArray results As DialogResult())
+		Dim answered As Integer = 0
+		Dim t As New Timer With {.Interval = 200}
+		AddHandler t.Tick, Sub()
+			For Each dlg As Form In Application.OpenForms
+				If dlg IsNot f AndAlso dlg.Visible AndAlso dlg.Modal AndAlso answered < results.Length Then
+					dlg.DialogResult = results(answered)
+					answered += 1
+					Exit For
+				End If
+			Next
+			If answered = results.Length Then
+				t.Dispose()
+			End If
+		End Sub
+		t.Start()
+	End Sub
+
 	#Region "Files"
 	<Fact>
 	Public Sub Start_ShowsUntitledTitle()
@@ -130,6 +152,19 @@ Public Class Form1Tests
 			f.mnuFileNew.PerformClick()
 			Assert.Equal("[無題]" & Title, f.Text)
 			Assert.False(f.tbUndo.Enabled)
+		End Using
+	End Sub
+
+	<Fact>
+	Public Sub FileOpen_SavedAndThenCancelledShowsSavedTitle()
+		Using f As New Form1
+			Dim path As String = Open(f, "abc")
+			TypeText(f, "x")
+			f.Show()
+			Answer(f, DialogResult.Yes, DialogResult.Cancel)
+			f.mnuFileOpen.PerformClick()
+			Assert.Equal("xabc", File.ReadAllText(path))
+			Assert.Equal(path & Title, f.Text)
 		End Using
 	End Sub
 	#End Region
