@@ -43,7 +43,7 @@ Partial Class Form1
 	Friend WithEvents tbFileNew As ToolBarButton
 	Friend WithEvents tbFileOpen As ToolBarButton
 	Friend WithEvents tbFileSave As ToolBarButton
-	Friend WithEvents tbCat As ToolBarButton
+	Friend WithEvents tbCut As ToolBarButton
 	Friend WithEvents tbCopy As ToolBarButton
 	Friend WithEvents tbPaste As ToolBarButton
 	Friend WithEvents tbSep1 As ToolBarButton
@@ -117,7 +117,7 @@ Partial Class Form1
 		Me.tbFileOpen = New System.Windows.Forms.ToolBarButton
 		Me.tbFileSave = New System.Windows.Forms.ToolBarButton
 		Me.tbSep1 = New System.Windows.Forms.ToolBarButton
-		Me.tbCat = New System.Windows.Forms.ToolBarButton
+		Me.tbCut = New System.Windows.Forms.ToolBarButton
 		Me.tbCopy = New System.Windows.Forms.ToolBarButton
 		Me.tbPaste = New System.Windows.Forms.ToolBarButton
 		Me.tbSep2 = New System.Windows.Forms.ToolBarButton
@@ -337,7 +337,7 @@ Partial Class Form1
 		' toolBar1
 		' 
 		Me.toolBar1.Appearance = System.Windows.Forms.ToolBarAppearance.Flat
-		Me.toolBar1.Buttons.AddRange(New System.Windows.Forms.ToolBarButton() {Me.tbFileNew, Me.tbFileOpen, Me.tbFileSave, Me.tbSep1, Me.tbCat, Me.tbCopy, Me.tbPaste, Me.tbSep2, Me.tbUndo, Me.tbRedo})
+		Me.toolBar1.Buttons.AddRange(New System.Windows.Forms.ToolBarButton() {Me.tbFileNew, Me.tbFileOpen, Me.tbFileSave, Me.tbSep1, Me.tbCut, Me.tbCopy, Me.tbPaste, Me.tbSep2, Me.tbUndo, Me.tbRedo})
 		Me.toolBar1.DropDownArrows = True
 		Me.toolBar1.ImageList = Me.imageList1
 		Me.toolBar1.Location = New System.Drawing.Point(0, 0)
@@ -365,10 +365,10 @@ Partial Class Form1
 		' 
 		Me.tbSep1.Style = System.Windows.Forms.ToolBarButtonStyle.Separator
 		' 
-		' tbCat
+		' tbCut
 		' 
-		Me.tbCat.ImageIndex = 3
-		Me.tbCat.ToolTipText = "切り取り"
+		Me.tbCut.ImageIndex = 3
+		Me.tbCut.ToolTipText = "切り取り"
 		' 
 		' tbCopy
 		' 

@@ -579,7 +579,7 @@ Public Class Form1
 			mnuFileOpen_Click(Nothing, Nothing)
 		ElseIf e.Button.Equals(tbFileSave) Then
 			mnuFileSave_Click(Nothing, Nothing)
-		ElseIf e.Button.Equals(tbCat) Then
+		ElseIf e.Button.Equals(tbCut) Then
 			mnuCut_Click(Nothing, Nothing)
 		ElseIf e.Button.Equals(tbCopy) Then
 			mnuCopy_Click(Nothing, Nothing)

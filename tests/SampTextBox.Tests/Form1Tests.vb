@@ -225,7 +225,7 @@ Public Class Form1Tests
 		Using f As New Form1
 			Open(f, "abc")
 			SelectText(f, 0, 0, 3, 0)
-			Raise(f.toolBar1, "OnButtonClick", New ToolBarButtonClickEventArgs(f.tbCat))
+			Raise(f.toolBar1, "OnButtonClick", New ToolBarButtonClickEventArgs(f.tbCut))
 			Assert.Equal("", Saved(f))
 		End Using
 	End Sub
