@@ -492,8 +492,8 @@ Public Class Form1
 	Private Sub SetTitle()
 		' Builds "<name><mark> - <title>", where the mark is "*" when modified. An untitled,
 		' unchanged document shows "[無題] - " followed by the title.
-		Dim strModify As String = Nothing
-		Dim str As String = Nothing
+		Dim strModify As String
+		Dim strFileName As String
 		If alpTextBox1.Modified Then
 			strModify = "* - "
 		Else
@@ -502,12 +502,12 @@ Public Class Form1
 
 		' A file name of Nothing marks a document with no file yet.
 		If alpTextBox1.FileName Is Nothing Then
-			str = "[無題]"
+			strFileName = "[無題]"
 		Else
-			str = alpTextBox1.FileName
+			strFileName = alpTextBox1.FileName
 		End If
 
-		Me.Text = str & strModify & title
+		Me.Text = strFileName & strModify & title
 
 	End Sub
 
